@@ -1,6 +1,14 @@
 using System;
 using System.Collections.Generic;
+using System.Drawing;
+using System.IO;
+using System.Linq;
+using System.Text.RegularExpressions;
 using System.Windows.Forms;
+using DiscUtils;
+using DiscUtils.Iso9660;
+using DiscUtils.Udf;
+using OPL_Manager.My.Resources;
 namespace OPL_Manager
 {
 	/// <summary>One listed game: a PS2 ISO, a PS1 VCD or an APP.</summary>
@@ -45,6 +53,18 @@ namespace OPL_Manager
 		private GroupBox _GroupBox2;
 		private Label _BadISO_errorMsg;
 		private System.ComponentModel.IContainer components;
+		private MenuStrip MainMenu;
+		private ToolStripMenuItem Menu_Settings;
+		private ToolStripMenuItem Menu_Tools;
+		private ToolStripMenuItem Menu_Help;
+		internal ListView GameList;
+		private ColumnHeader Col_Title;
+
+		/// <summary>The three kinds of game, in the order of their filters and stats labels.</summary>
+		private static readonly string[] Kinds = { "PS2", "POPS", "APPS" };
+
+		/// <summary>A game ID at the start of a name, followed by a dot: "SLUS_123.45.".</summary>
+		private static readonly Regex IdPrefix = new Regex(@"^([A-Z]{4}_[0-9]{3}\.[0-9]{2})\.");
 
 		/// <summary>The game folder (CD/, DVD/, POPS/, APPS/, ART/).</summary>
 		internal string GameFolder { get; set; }
@@ -55,15 +75,246 @@ namespace OPL_Manager
 		public OPLM_Main()
 		{
 			InitializeComponent();
+			GameFolder = OplSettings.ReadIni("OPLFolder", "");
 		}
 
 		private void InitializeComponent()
 		{
+			this.MainMenu = new MenuStrip();
+			this.Menu_Settings = new ToolStripMenuItem();
+			this.Menu_Settings_UseOldIsoFormat = new ToolStripMenuItem();
+			this.Menu_Settings_CfgDevToggle = new ToolStripMenuItem();
+			this.Menu_Tools = new ToolStripMenuItem();
+			this.Menu_Tools_ConvertISONaming = new ToolStripMenuItem();
+			this.Menu_Tools_OplSimulator = new ToolStripMenuItem();
+			this.Menu_Tools_APPInstaller = new ToolStripMenuItem();
+			this.Menu_LocalHDDOptions = new ToolStripMenuItem();
+			this.Menu_LocalHDDOptions_GetList = new ToolStripMenuItem();
+			this.Menu_Help = new ToolStripMenuItem();
+			this.Menu_Help_Homepage = new ToolStripMenuItem();
+			this.Menu_Help_Facebook = new ToolStripMenuItem();
+			this.GameList = new ListView();
+			this.Col_Title = new ColumnHeader();
+			this.Col_Type = new ColumnHeader();
+			this.ColumnHeader5 = new ColumnHeader();
+			this.ColumnHeader6 = new ColumnHeader();
+			this.GroupBox1 = new GroupBox();
+			this.CB_Filter_PS2 = new CheckBox();
+			this.CB_Filter_POPS = new CheckBox();
+			this.CB_Filter_APPS = new CheckBox();
+			this.GlobalStats_PS2 = new Label();
+			this.GlobalStats_PS2_Count = new Label();
+			this.GlobalStats_PS2_Size = new Label();
+			this.GlobalStats_PS1 = new Label();
+			this.GlobalStats_PS1_Count = new Label();
+			this.GlobalStats_PS1_Size = new Label();
+			this.GlobalStats_APPS = new Label();
+			this.GlobalStats_APP_Count = new Label();
+			this.GlobalStats_APP_Size = new Label();
+			this.GroupBox2 = new GroupBox();
+			this.BadISO_errorMsg = new Label();
+			this.BadISO_BatchRenameISO = new Button();
+			this.BadISO_BatchRenameVCD = new Button();
+			this.SuspendLayout();
+			//
+			// MainMenu
+			//
+			this.MainMenu.Items.AddRange(new ToolStripItem[] { this.Menu_Settings, this.Menu_Tools, this.Menu_LocalHDDOptions, this.Menu_Help });
+			this.Menu_Settings.Text = Translated.MAIN_TOOLBAR_SETTINGS;
+			this.Menu_Settings.DropDownItems.AddRange(new ToolStripItem[] { this.Menu_Settings_UseOldIsoFormat, this.Menu_Settings_CfgDevToggle });
+			this.Menu_Settings_UseOldIsoFormat.Text = Translated.MAIN_TOOLBAR_SETTINGS_ISO_FORMAT;
+			this.Menu_Settings_CfgDevToggle.Text = Translated.MAIN_TOOLBAR_SETTINGS_CFGDEV;
+			this.Menu_Tools.Text = Translated.MAIN_TOOLBAR_TOOLS;
+			this.Menu_Tools.DropDownItems.AddRange(new ToolStripItem[] { this.Menu_Tools_ConvertISONaming, this.Menu_Tools_OplSimulator, this.Menu_Tools_APPInstaller });
+			this.Menu_Tools_ConvertISONaming.Text = Translated.MAIN_TOOLBAR_TOOLS_CONVERT_ISO_NAMING;
+			this.Menu_Tools_OplSimulator.Text = Translated.MAIN_TOOLBAR_TOOLS_GALLERY;
+			this.Menu_Tools_APPInstaller.Text = Translated.MAIN_TOOLBAR_TOOLS_APPINSTALLER;
+			this.Menu_LocalHDDOptions.Text = Translated.MAIN_TOOLBAR_LOCALHDD;
+			this.Menu_LocalHDDOptions.DropDownItems.Add(this.Menu_LocalHDDOptions_GetList);
+			this.Menu_LocalHDDOptions_GetList.Text = Translated.MAIN_TOOLBAR_LOCALHDD_GETGAMES;
+			this.Menu_Help.Text = Translated.MAIN_TOOLBAR_HELP;
+			this.Menu_Help.DropDownItems.AddRange(new ToolStripItem[] { this.Menu_Help_Homepage, this.Menu_Help_Facebook });
+			this.Menu_Help_Homepage.Text = Translated.MAIN_TOOLBAR_HELP_PS2HOME;
+			this.Menu_Help_Facebook.Text = "Facebook";
+			//
+			// GameList
+			//
+			this.GameList.Columns.AddRange(new ColumnHeader[] { this.Col_Title, this.Col_Type, this.ColumnHeader5, this.ColumnHeader6 });
+			this.GameList.Anchor = AnchorStyles.Top | AnchorStyles.Bottom | AnchorStyles.Left | AnchorStyles.Right;
+			this.GameList.FullRowSelect = true;
+			this.GameList.Location = new Point(12, 36);
+			this.GameList.Size = new Size(600, 512);
+			this.GameList.Sorting = SortOrder.Ascending;
+			this.GameList.View = View.Details;
+			this.Col_Title.Text = Translated.MAIN_TAB_MAIN_TABLE_COL_GAME;
+			this.Col_Title.Width = 300;
+			this.Col_Type.Text = Translated.MAIN_TAB_MAIN_TABLE_COL_TYPE;
+			this.Col_Type.Width = 60;
+			this.ColumnHeader5.Text = Translated.MAIN_TAB_MAIN_TABLE_COL_ID;
+			this.ColumnHeader5.Width = 100;
+			this.ColumnHeader6.Text = Translated.MAIN_TAB_MAIN_TABLE_COL_SIZE;
+			this.ColumnHeader6.Width = 90;
+			//
+			// GroupBox1
+			//
+			this.GroupBox1.Anchor = AnchorStyles.Top | AnchorStyles.Right;
+			this.GroupBox1.Controls.AddRange(new Control[] { this.CB_Filter_PS2, this.CB_Filter_POPS, this.CB_Filter_APPS });
+			this.GroupBox1.Location = new Point(624, 36);
+			this.GroupBox1.Size = new Size(264, 50);
+			this.GroupBox1.Text = Translated.MAIN_TOOLBAR_VIEW;
+			CheckBox[] filters = { this.CB_Filter_PS2, this.CB_Filter_POPS, this.CB_Filter_APPS };
+			for (int i = 0; i < 3; i++)
+			{
+				filters[i].AutoSize = true;
+				filters[i].Checked = true;
+				filters[i].Location = new Point(10 + 80 * i, 20);
+				filters[i].Text = Kinds[i];
+				filters[i].CheckedChanged += new EventHandler(this.Filter_CheckedChanged);
+			}
+			//
+			// GlobalStats
+			//
+			Label[,] stats = {
+				{ this.GlobalStats_PS2, this.GlobalStats_PS2_Count, this.GlobalStats_PS2_Size },
+				{ this.GlobalStats_PS1, this.GlobalStats_PS1_Count, this.GlobalStats_PS1_Size },
+				{ this.GlobalStats_APPS, this.GlobalStats_APP_Count, this.GlobalStats_APP_Size } };
+			for (int i = 0; i < 3; i++)
+				for (int j = 0; j < 3; j++)
+				{
+					stats[i, j].Anchor = AnchorStyles.Top | AnchorStyles.Right;
+					stats[i, j].AutoSize = true;
+					stats[i, j].Location = new Point(new[] { 624, 684, 774 }[j], 100 + 24 * i);
+					this.Controls.Add(stats[i, j]);
+				}
+			this.GlobalStats_PS2.Text = Kinds[0];
+			this.GlobalStats_PS1.Text = Kinds[1];
+			this.GlobalStats_APPS.Text = Kinds[2];
+			//
+			// GroupBox2
+			//
+			this.GroupBox2.Anchor = AnchorStyles.Top | AnchorStyles.Right;
+			this.GroupBox2.Controls.AddRange(new Control[] { this.BadISO_errorMsg, this.BadISO_BatchRenameISO, this.BadISO_BatchRenameVCD });
+			this.GroupBox2.Location = new Point(624, 180);
+			this.GroupBox2.Size = new Size(264, 130);
+			this.GroupBox2.Text = Translated.Global_Error;
+			this.GroupBox2.Visible = false;
+			this.BadISO_errorMsg.Location = new Point(10, 20);
+			this.BadISO_errorMsg.Size = new Size(244, 54);
+			this.BadISO_BatchRenameISO.Location = new Point(10, 84);
+			this.BadISO_BatchRenameISO.Size = new Size(118, 30);
+			this.BadISO_BatchRenameISO.Text = Translated.ToolsConvertIsoNames_Rename;
+			this.BadISO_BatchRenameVCD.Location = new Point(136, 84);
+			this.BadISO_BatchRenameVCD.Size = new Size(118, 30);
+			this.BadISO_BatchRenameVCD.Text = Translated.ToolsConvertVcdNames_Title;
+			//
+			// OPLM_Main
+			//
+			this.ClientSize = new Size(900, 560);
+			this.Controls.AddRange(new Control[] { this.GameList, this.GroupBox1, this.GroupBox2, this.MainMenu });
+			this.MainMenuStrip = this.MainMenu;
+			this.Text = "PS2 game folder";
+			this.Load += new EventHandler(this.OPLM_Main_Load);
+			this.ResumeLayout(false);
+			this.PerformLayout();
+		}
+
+		/// <summary>Asks for the game folder once when the saved one is not set or missing, then lists the games.</summary>
+		private void OPLM_Main_Load(object sender, EventArgs e)
+		{
+			if (!Directory.Exists(GameFolder))
+				using (FolderBrowserDialog dialog = new FolderBrowserDialog { Description = Translated.MAIN_STRINGS_CHOOSE_OPL_FOLDER })
+				{
+					if (dialog.ShowDialog(this) != DialogResult.OK)
+						return;
+					GameFolder = dialog.SelectedPath;
+					OplSettings.writeIni("OPLFolder", GameFolder);
+				}
+			RefreshGames();
 		}
 
 		/// <summary>Scans the game folder again and refreshes the list, the stats and the bad-names box.</summary>
 		internal void RefreshGames()
 		{
+			Games = new List<GameEntry>();
+			foreach (string file in FilesIn("CD", ".iso").Concat(FilesIn("DVD", ".iso")))
+				AddGame(file, Kinds[0]);
+			foreach (string file in FilesIn("POPS", ".vcd"))
+				AddGame(file, Kinds[1]);
+			foreach (string file in FilesIn("APPS", ".elf"))
+				AddGame(file, Kinds[2]);
+			ShowGames();
+		}
+
+		/// <summary>The files of a subfolder of the game folder (APPS/ with its subfolders) that end in the extension, in any case.</summary>
+		private IEnumerable<string> FilesIn(string folder, string extension)
+		{
+			string path = Path.Combine(GameFolder, folder);
+			if (!Directory.Exists(path))
+				return new string[0];
+			return Directory.GetFiles(path, "*", folder == "APPS" ? SearchOption.AllDirectories : SearchOption.TopDirectoryOnly)
+				.Where(file => file.EndsWith(extension, StringComparison.OrdinalIgnoreCase));
+		}
+
+		/// <summary>Adds a game: the ID from an "ID." name prefix, else for an ISO from the image; an APP in a folder of its own takes the folder's name.</summary>
+		private void AddGame(string file, string type)
+		{
+			string name = Path.GetFileNameWithoutExtension(file);
+			string folder = Path.GetFileName(Path.GetDirectoryName(file));
+			Match id = IdPrefix.Match(name);
+			Games.Add(new GameEntry
+			{
+				Title = type == Kinds[2] && folder != "APPS" ? folder : name.Substring(id.Length),
+				Type = type,
+				GameID = id.Success ? id.Groups[1].Value : type == Kinds[0] ? ReadIsoID(file) : "",
+				FilePath = file,
+				Size = new FileInfo(file).Length
+			});
+		}
+
+		/// <summary>The ID on the BOOT2 line of the image's SYSTEM.CNF (ISO 9660, else UDF), or "" when it can't be read.</summary>
+		private static string ReadIsoID(string iso)
+		{
+			try
+			{
+				using (FileStream stream = File.OpenRead(iso))
+				using (DiscFileSystem disc = CDReader.Detect(stream) ? (DiscFileSystem)new CDReader(stream, true) : new UdfReader(stream))
+				using (StreamReader reader = new StreamReader(disc.OpenFile("SYSTEM.CNF", FileMode.Open)))
+				{
+					string line;
+					while ((line = reader.ReadLine()) != null)
+						if (line.TrimStart().StartsWith("BOOT2"))
+							return Regex.Match(line.ToUpperInvariant(), @"[A-Z]{4}_[0-9]{3}\.[0-9]{2}").Value;
+				}
+			}
+			catch (Exception)
+			{
+			}
+			return "";
+		}
+
+		/// <summary>Fills the list with the kinds the filters let through, and shows the stats.</summary>
+		private void ShowGames()
+		{
+			CheckBox[] filters = { CB_Filter_PS2, CB_Filter_POPS, CB_Filter_APPS };
+			GameList.BeginUpdate();
+			GameList.Items.Clear();
+			foreach (GameEntry game in Games)
+				if (filters[Array.IndexOf(Kinds, game.Type)].Checked)
+					GameList.Items.Add(new ListViewItem(new[] { game.Title, game.Type, game.GameID, (game.Size / 1048576.0).ToString("0.00") }));
+			GameList.EndUpdate();
+			Label[] counts = { GlobalStats_PS2_Count, GlobalStats_PS1_Count, GlobalStats_APP_Count };
+			Label[] sizes = { GlobalStats_PS2_Size, GlobalStats_PS1_Size, GlobalStats_APP_Size };
+			for (int i = 0; i < 3; i++)
+			{
+				List<GameEntry> kind = Games.FindAll(game => game.Type == Kinds[i]);
+				counts[i].Text = string.Format(Translated.MAIN_TAB_MAIN_GLOBALSTATS_COUNT, kind.Count);
+				sizes[i].Text = string.Format(Translated.MAIN_TAB_MAIN_GLOBALSTATS_SIZE, (kind.Sum(game => game.Size) / 1048576.0).ToString("0.00"));
+			}
+		}
+
+		private void Filter_CheckedChanged(object sender, EventArgs e)
+		{
+			ShowGames();
 		}
 
 		private void Menu_Settings_CfgDevToggle_Click(object sender, EventArgs e) { }

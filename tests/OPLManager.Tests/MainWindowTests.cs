@@ -1,0 +1,59 @@
+using System.IO;
+using System.Linq;
+using System.Text;
+using DiscUtils.Iso9660;
+using Xunit;
+namespace OPL_Manager.Tests
+{
+	public class MainWindowTests
+	{
+		private static string NewFolder()
+		{
+			string folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName());
+			foreach (string sub in new[] { "CD", "DVD", "POPS", "APPS/Tool" })
+				Directory.CreateDirectory(Path.Combine(folder, sub));
+			return folder;
+		}
+
+		private static void Write(string folder, string file, string text)
+		{
+			File.WriteAllText(Path.Combine(folder, file), text);
+		}
+
+		/// <summary>An image holding SYSTEM.CNF whose BOOT2 line names the ID.</summary>
+		private static void WriteIso(string folder, string file, string id)
+		{
+			CDBuilder builder = new CDBuilder();
+			builder.AddFile("SYSTEM.CNF", Encoding.ASCII.GetBytes("BOOT2 = cdrom0:\\" + id + ";1\r\nVER = 1.00\r\n"));
+			builder.Build(Path.Combine(folder, file));
+		}
+
+		private static OPLM_Main Window(string folder)
+		{
+			OPLM_Main main = new OPLM_Main { GameFolder = folder };
+			main.RefreshGames();
+			return main;
+		}
+
+		[Fact]
+		public void ScanListsEachKindWithIdsSizesStatsAndFilters()
+		{
+			string folder = NewFolder();
+			Write(folder, "CD/SLUS_123.45.Alpha.iso", "12345");
+			WriteIso(folder, "DVD/Beta.iso", "sles_543.21");
+			Write(folder, "POPS/SCUS_111.22.Gamma.VCD", "123");
+			Write(folder, "APPS/Tool/boot.elf", "1234567");
+			Write(folder, "APPS/readme.txt", "not an app");
+			using (OPLM_Main main = Window(folder))
+			{
+				Assert.Equal(new[] { "Alpha PS2 SLUS_123.45 5", "Beta PS2 SLES_543.21 " + new FileInfo(Path.Combine(folder, "DVD/Beta.iso")).Length, "Gamma POPS SCUS_111.22 3", "Tool APPS  7" },
+					main.Games.Select(g => g.Title + " " + g.Type + " " + g.GameID + " " + g.Size).OrderBy(s => s));
+				Assert.Equal("Count: 2", main.GlobalStats_PS2_Count.Text);
+				Assert.Equal("Count: 1", main.GlobalStats_PS1_Count.Text);
+				Assert.Equal("Size: 0.00 MB", main.GlobalStats_APP_Size.Text);
+				main.CB_Filter_POPS.Checked = false;
+				Assert.Equal(new[] { "Alpha", "Beta", "Tool" }, main.GameList.Items.Cast<System.Windows.Forms.ListViewItem>().Select(i => i.Text));
+			}
+		}
+	}
+}
