@@ -292,7 +292,14 @@ namespace OPL_Manager
 			return "";
 		}
 
-		/// <summary>Fills the list with the kinds the filters let through, and shows the stats.</summary>
+		/// <summary>Whether a file name breaks the naming: a VCD needs an "ID." prefix; an ISO needs one under the old naming and must lack it under the new.</summary>
+		internal static bool IsBadName(string file, bool oldIsoNaming)
+		{
+			bool prefixed = IdPrefix.IsMatch(Path.GetFileNameWithoutExtension(file));
+			return file.EndsWith(".vcd", StringComparison.OrdinalIgnoreCase) ? !prefixed : prefixed != oldIsoNaming;
+		}
+
+		/// <summary>Fills the list with the kinds the filters let through, and shows the stats and the bad-names box.</summary>
 		private void ShowGames()
 		{
 			CheckBox[] filters = { CB_Filter_PS2, CB_Filter_POPS, CB_Filter_APPS };
@@ -310,6 +317,15 @@ namespace OPL_Manager
 				counts[i].Text = string.Format(Translated.MAIN_TAB_MAIN_GLOBALSTATS_COUNT, kind.Count);
 				sizes[i].Text = string.Format(Translated.MAIN_TAB_MAIN_GLOBALSTATS_SIZE, (kind.Sum(game => game.Size) / 1048576.0).ToString("0.00"));
 			}
+			int badIsos = BadGames(Kinds[0], Menu_Settings_UseOldIsoFormat.Checked).Count;
+			int badVcds = BadGames(Kinds[1], false).Count;
+			BadISO_errorMsg.Text = string.Format(Translated.MAIN_STRINGS_BAD_ISO_MSGBOX, badIsos, badVcds);
+			GroupBox2.Visible = badIsos + badVcds > 0;
+		}
+
+		private List<GameEntry> BadGames(string type, bool oldIsoNaming)
+		{
+			return Games.FindAll(game => game.Type == type && IsBadName(game.FilePath, oldIsoNaming));
 		}
 
 		private void Filter_CheckedChanged(object sender, EventArgs e)
@@ -317,10 +333,77 @@ namespace OPL_Manager
 			ShowGames();
 		}
 
+		/// <summary>Renames the ISOs that break the naming to it: to old the ID the scan read from the image goes in front, to new the "ID." prefix goes. Returns how many were renamed; left gets the files left as they were.</summary>
+		internal int RenameBadIsos(bool toOld, out List<string> left)
+		{
+			return RenameGames(BadGames(Kinds[0], toOld), game => toOld ? IdName(game.GameID, game.FilePath) : IdPrefix.Replace(Path.GetFileName(game.FilePath), ""), out left);
+		}
+
+		/// <summary>Puts "ID." in front of each VCD that lacks it, the ID found inside the file. Returns how many were renamed; left gets the files left as they were.</summary>
+		internal int RenameBadVcds(out List<string> left)
+		{
+			return RenameGames(BadGames(Kinds[1], false), game => IdName(PS2_Code.GetPS2Code(game.FilePath).ToUpperInvariant(), game.FilePath), out left);
+		}
+
+		private static string IdName(string id, string file)
+		{
+			return id == "" ? "" : id + "." + Path.GetFileName(file);
+		}
+
+		/// <summary>Gives each game the name newName makes; a game with no new name ("") or whose new name exists is left. Refreshes the list.</summary>
+		private int RenameGames(List<GameEntry> games, Func<GameEntry, string> newName, out List<string> left)
+		{
+			int renamed = 0;
+			left = new List<string>();
+			foreach (GameEntry game in games)
+			{
+				string name = newName(game);
+				string target = Path.Combine(Path.GetDirectoryName(game.FilePath), name);
+				if (name == "" || File.Exists(target))
+					left.Add(game.FilePath);
+				else
+				{
+					File.Move(game.FilePath, target);
+					renamed++;
+				}
+			}
+			RefreshGames();
+			return renamed;
+		}
+
+		private void ReportRenames(int renamed, List<string> left)
+		{
+			string text = string.Format(Translated.ToolsConvertIsoNames_TableConverted, renamed);
+			if (left.Count > 0)
+				text += "\n\n" + Translated.ToolsConvertVcdNames_ErrorRenamingFile + "\n" + string.Join("\n", left);
+			MessageBox.Show(this, text, Translated.GlobalString_OperationComplete);
+		}
+
 		private void Menu_Settings_CfgDevToggle_Click(object sender, EventArgs e) { }
 		private void Menu_Settings_UseOldIsoFormat_Click(object sender, EventArgs e) { }
-		private void Menu_Tools_ConvertISONaming_Click(object sender, EventArgs e) { }
-		private void BadISO_BatchRename_Click(object sender, EventArgs e) { }
-		private void BadISO_BatchRenameVCD_Click(object sender, EventArgs e) { }
+
+		private void Menu_Tools_ConvertISONaming_Click(object sender, EventArgs e)
+		{
+			DialogResult answer = MessageBox.Show(this, Translated.ToolsConvertIsoNames_Explanation, Translated.ToolsConvertIsoNames_Title, MessageBoxButtons.YesNoCancel);
+			if (answer == DialogResult.Cancel)
+				return;
+			List<string> left;
+			int renamed = RenameBadIsos(answer == DialogResult.No, out left);
+			ReportRenames(renamed, left);
+		}
+
+		private void BadISO_BatchRename_Click(object sender, EventArgs e)
+		{
+			List<string> left;
+			int renamed = RenameBadIsos(Menu_Settings_UseOldIsoFormat.Checked, out left);
+			ReportRenames(renamed, left);
+		}
+
+		private void BadISO_BatchRenameVCD_Click(object sender, EventArgs e)
+		{
+			List<string> left;
+			int renamed = RenameBadVcds(out left);
+			ReportRenames(renamed, left);
+		}
 	}
 }

@@ -1,3 +1,4 @@
+using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Text;
@@ -53,6 +54,50 @@ namespace OPL_Manager.Tests
 				Assert.Equal("Size: 0.00 MB", main.GlobalStats_APP_Size.Text);
 				main.CB_Filter_POPS.Checked = false;
 				Assert.Equal(new[] { "Alpha", "Beta", "Tool" }, main.GameList.Items.Cast<System.Windows.Forms.ListViewItem>().Select(i => i.Text));
+			}
+		}
+
+		[Fact]
+		public void BadNamesFollowTheChosenIsoNamingAndVcdsNeedAnId()
+		{
+			Assert.False(OPLM_Main.IsBadName("CD/SLUS_123.45.Alpha.iso", true));
+			Assert.True(OPLM_Main.IsBadName("CD/Alpha.iso", true));
+			Assert.True(OPLM_Main.IsBadName("CD/SLUS_123.45.Alpha.iso", false));
+			Assert.False(OPLM_Main.IsBadName("CD/Alpha.iso", false));
+			Assert.False(OPLM_Main.IsBadName("POPS/SCUS_111.22.Gamma.VCD", false));
+			Assert.True(OPLM_Main.IsBadName("POPS/Gamma.vcd", true));
+		}
+
+		[Fact]
+		public void IsoRenameToOldReadsTheIdAndToNewDropsIt()
+		{
+			string folder = NewFolder();
+			WriteIso(folder, "DVD/Beta.iso", "SLES_543.21");
+			Write(folder, "CD/Junk.iso", "no image");
+			using (OPLM_Main main = Window(folder))
+			{
+				List<string> left;
+				Assert.Equal(1, main.RenameBadIsos(true, out left));
+				Assert.Equal(new[] { Path.Combine(folder, "CD", "Junk.iso") }, left);
+				Assert.True(File.Exists(Path.Combine(folder, "DVD/SLES_543.21.Beta.iso")));
+				Assert.Equal(1, main.RenameBadIsos(false, out left));
+				Assert.Empty(left);
+				Assert.True(File.Exists(Path.Combine(folder, "DVD/Beta.iso")));
+			}
+		}
+
+		[Fact]
+		public void VcdRenamePutsTheIdFoundInsideInFront()
+		{
+			string folder = NewFolder();
+			Write(folder, "POPS/Gamma.VCD", "header BOOT = cdrom:\\scus_111.22;1 data");
+			Write(folder, "POPS/Delta.VCD", "no id here");
+			using (OPLM_Main main = Window(folder))
+			{
+				List<string> left;
+				Assert.Equal(1, main.RenameBadVcds(out left));
+				Assert.Equal(new[] { Path.Combine(folder, "POPS", "Delta.VCD") }, left);
+				Assert.Equal("SCUS_111.22", main.Games.Single(g => g.Title == "Gamma").GameID);
 			}
 		}
 	}
