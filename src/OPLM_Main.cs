@@ -76,6 +76,8 @@ namespace OPL_Manager
 		{
 			InitializeComponent();
 			GameFolder = OplSettings.ReadIni("OPLFolder", "");
+			Menu_Settings_UseOldIsoFormat.Checked = OplSettings.ReadIni("UseOldIsoFormat", "False") == "True";
+			Menu_Settings_CfgDevToggle.Checked = OplSettings.ReadIni("CfgDev", "False") == "True";
 		}
 
 		private void InitializeComponent()
@@ -379,8 +381,31 @@ namespace OPL_Manager
 			MessageBox.Show(this, text, Translated.GlobalString_OperationComplete);
 		}
 
-		private void Menu_Settings_CfgDevToggle_Click(object sender, EventArgs e) { }
-		private void Menu_Settings_UseOldIsoFormat_Click(object sender, EventArgs e) { }
+		/// <summary>Flips the old ISO naming, saves it and shows the list and the bad-names box again.</summary>
+		internal void ToggleOldIsoFormat()
+		{
+			Menu_Settings_UseOldIsoFormat.Checked = !Menu_Settings_UseOldIsoFormat.Checked;
+			OplSettings.writeIni("UseOldIsoFormat", Menu_Settings_UseOldIsoFormat.Checked.ToString());
+			ShowGames();
+		}
+
+		/// <summary>Flips the CFG developer mode and saves it.</summary>
+		internal void ToggleCfgDev()
+		{
+			Menu_Settings_CfgDevToggle.Checked = !Menu_Settings_CfgDevToggle.Checked;
+			OplSettings.writeIni("CfgDev", Menu_Settings_CfgDevToggle.Checked.ToString());
+		}
+
+		private void Menu_Settings_CfgDevToggle_Click(object sender, EventArgs e)
+		{
+			ToggleCfgDev();
+			MessageBox.Show(this, Menu_Settings_CfgDevToggle.Checked ? Translated.MAIN_STRINGS_CFGDEV_ACTIVATED : Translated.MAIN_STRINGS_CFGDEV_DISABLED);
+		}
+
+		private void Menu_Settings_UseOldIsoFormat_Click(object sender, EventArgs e)
+		{
+			ToggleOldIsoFormat();
+		}
 
 		private void Menu_Tools_ConvertISONaming_Click(object sender, EventArgs e)
 		{

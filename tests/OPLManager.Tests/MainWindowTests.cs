@@ -100,5 +100,21 @@ namespace OPL_Manager.Tests
 				Assert.Equal("SCUS_111.22", main.Games.Single(g => g.Title == "Gamma").GameID);
 			}
 		}
+
+		[Fact]
+		public void NamingAndCfgDevSettingsAreSavedAndReadBack()
+		{
+			using (OPLM_Main main = Window(NewFolder()))
+			{
+				bool oldNaming = main.Menu_Settings_UseOldIsoFormat.Checked, cfgDev = main.Menu_Settings_CfgDevToggle.Checked;
+				main.ToggleOldIsoFormat();
+				main.ToggleCfgDev();
+				using (OPLM_Main again = new OPLM_Main())
+				{
+					Assert.Equal(!oldNaming, again.Menu_Settings_UseOldIsoFormat.Checked);
+					Assert.Equal(!cfgDev, again.Menu_Settings_CfgDevToggle.Checked);
+				}
+			}
+		}
 	}
 }
