@@ -1,10 +1,79 @@
 using System;
+using System.Collections.Generic;
+using System.Diagnostics;
+using System.Globalization;
+using System.IO;
+using System.Linq;
+using System.Text.RegularExpressions;
 using System.Windows.Forms;
+using Microsoft.VisualBasic;
+using CsvHelper;
+using OPL_Manager.My.Resources;
 namespace OPL_Manager
 {
 	public partial class OPLM_Main
 	{
-		private void Menu_LocalHDDOptions_GetList_Click(object sender, EventArgs e) { }
+		/// <summary>One game line of `hdl_dump hdl_toc`: type, size (NNNMB), flags, dma, startup (the ID), name (rest of the line).</summary>
+		private static readonly Regex HdlTocLine = new Regex(@"^(CD|DVD)\s+(\d+)MB\s+\S+\s+\S+\s+(\S+)\s+(.+)$");
+
+		/// <summary>Runs `hdl_dump hdl_toc device` (hdl_dump found on PATH) and returns its games; error is its stderr when it fails or lists no game, else null.</summary>
+		internal static List<BatchGameInfo> ReadHddGames(string device, out string error)
+		{
+			var start = new ProcessStartInfo("hdl_dump", "hdl_toc \"" + device + "\"")
+			{
+				UseShellExecute = false,
+				RedirectStandardOutput = true,
+				RedirectStandardError = true
+			};
+			var games = new List<BatchGameInfo>();
+			using (var p = Process.Start(start))
+			{
+				var stderr = p.StandardError.ReadToEndAsync();
+				string line;
+				while ((line = p.StandardOutput.ReadLine()) != null)
+				{
+					Match m = HdlTocLine.Match(line);
+					if (m.Success)
+						games.Add(new BatchGameInfo { DiscType = m.Groups[1].Value, Size = m.Groups[2].Value, GameID = m.Groups[3].Value, Title = m.Groups[4].Value });
+				}
+				p.WaitForExit();
+				error = p.ExitCode != 0 || games.Count == 0 ? stderr.Result.Trim() : null;
+				if (error == "")
+					error = "No game found on " + device;
+			}
+			return games;
+		}
+
+		/// <summary>Writes the games to a CSV file, one header row.</summary>
+		internal static void WriteGameListCsv(List<BatchGameInfo> games, string path)
+		{
+			using (var writer = new StreamWriter(path))
+			using (var csv = new CsvWriter(writer, CultureInfo.InvariantCulture))
+				csv.WriteRecords(games);
+		}
+
+		private void Menu_LocalHDDOptions_GetList_Click(object sender, EventArgs e)
+		{
+			string device = Interaction.InputBox(Translated.GLOBAL_DEVICE, "PS2 hard disk", OplSettings.ReadIni("HddDevice", ""));
+			if (device == "")
+				return;
+			OplSettings.writeIni("HddDevice", device);
+			string error;
+			List<BatchGameInfo> games = ReadHddGames(device, out error);
+			if (error != null)
+			{
+				MessageBox.Show(error, Translated.Global_Error, MessageBoxButtons.OK, MessageBoxIcon.Error);
+				return;
+			}
+			using (var dialog = new SaveFileDialog { Filter = "CSV (*.csv)|*.csv", FileName = "games.csv" })
+			{
+				if (dialog.ShowDialog(this) != DialogResult.OK)
+					return;
+				WriteGameListCsv(games, dialog.FileName);
+			}
+			MessageBox.Show(games.Count + " games, " + games.Sum(g => long.Parse(g.Size)) + " MB", Translated.GlobalString_OperationComplete, MessageBoxButtons.OK, MessageBoxIcon.Information);
+		}
+
 		private void Menu_Tools_GameGallery_Click(object sender, EventArgs e) { }
 		private void APPInstallerToolStripMenuItem_Click(object sender, EventArgs e) { }
 		private void Menu_Help_HomePage_Click(object sender, EventArgs e) { }

@@ -1,0 +1,55 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Text;
+using Xunit;
+namespace OPL_Manager.Tests
+{
+	public class ToolsTests
+	{
+		static ToolsTests()
+		{
+			// Puts the repo's stubs/ (hdl_dump stand-in) first on this process's PATH.
+			string dir = AppDomain.CurrentDomain.BaseDirectory;
+			while (!File.Exists(Path.Combine(dir, "stubs", "hdl_dump")))
+				dir = Path.GetDirectoryName(dir.TrimEnd('/'));
+			Environment.SetEnvironmentVariable("PATH", Path.Combine(dir, "stubs") + ":" + Environment.GetEnvironmentVariable("PATH"));
+		}
+
+		private static string NewFolder()
+		{
+			string dir = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"));
+			Directory.CreateDirectory(dir);
+			return dir;
+		}
+
+		[Fact]
+		public void HddGameListGoesToCsv()
+		{
+			string disk = NewFolder();
+			File.WriteAllBytes(Path.Combine(disk, "Small Game.iso"), new byte[4096].Concat(Encoding.ASCII.GetBytes("cdrom0:\\SLUS_123.45;1")).Concat(new byte[4096]).ToArray());
+			using (var big = File.Create(Path.Combine(disk, "Big  Game 2.iso")))
+			{
+				big.Write(Encoding.ASCII.GetBytes("SLES_543.21"), 0, 11);
+				big.SetLength(701L * 1048576 + 1); // sparse: 702 MB, over 700 so DVD
+			}
+			string error;
+			List<BatchGameInfo> games = OPLM_Main.ReadHddGames(disk, out error);
+			Assert.Null(error);
+			Assert.Equal(new[] { "Big  Game 2|SLES_543.21|DVD|702", "Small Game|SLUS_123.45|CD|1" }, games.Select(g => g.Title + "|" + g.GameID + "|" + g.DiscType + "|" + g.Size));
+			string csv = Path.Combine(disk, "games.csv");
+			OPLM_Main.WriteGameListCsv(games, csv);
+			Assert.Equal("Title,GameID,DiscType,Size\r\nBig  Game 2,SLES_543.21,DVD,702\r\nSmall Game,SLUS_123.45,CD,1\r\n", File.ReadAllText(csv));
+			Directory.Delete(disk, true);
+		}
+
+		[Fact]
+		public void HddMissingDeviceGivesHdlDumpError()
+		{
+			string error;
+			Assert.Empty(OPLM_Main.ReadHddGames("/nonexistent/disk", out error));
+			Assert.Equal("hdl_dump: /nonexistent/disk: no such device", error);
+		}
+	}
+}
