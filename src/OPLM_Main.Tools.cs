@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Diagnostics;
+using System.Drawing;
 using System.Globalization;
 using System.IO;
 using System.Linq;
@@ -74,7 +75,34 @@ namespace OPL_Manager
 			MessageBox.Show(games.Count + " games, " + games.Sum(g => long.Parse(g.Size)) + " MB", Translated.GlobalString_OperationComplete, MessageBoxButtons.OK, MessageBoxIcon.Information);
 		}
 
-		private void Menu_Tools_GameGallery_Click(object sender, EventArgs e) { }
+		/// <summary>Each listed game's title and cover (ART/ID_COV.jpg, else .png, else null).</summary>
+		internal List<KeyValuePair<string, string>> GalleryItems()
+		{
+			var items = new List<KeyValuePair<string, string>>();
+			foreach (GameEntry game in Games)
+			{
+				string art = Path.Combine(GameFolder, "ART", game.GameID + "_COV");
+				string cover = File.Exists(art + ".jpg") ? art + ".jpg" : File.Exists(art + ".png") ? art + ".png" : null;
+				items.Add(new KeyValuePair<string, string>(game.Title, cover));
+			}
+			return items;
+		}
+
+		private void Menu_Tools_GameGallery_Click(object sender, EventArgs e)
+		{
+			var gallery = new Form { Text = "Game gallery", Size = new Size(800, 600) };
+			var panel = new FlowLayoutPanel { Dock = DockStyle.Fill, AutoScroll = true };
+			foreach (KeyValuePair<string, string> item in GalleryItems())
+			{
+				var tile = new FlowLayoutPanel { FlowDirection = FlowDirection.TopDown, Size = new Size(150, 250) };
+				tile.Controls.Add(new PictureBox { Size = new Size(140, 200), SizeMode = PictureBoxSizeMode.Zoom, ImageLocation = item.Value });
+				tile.Controls.Add(new Label { Text = item.Key, Size = new Size(140, 40) });
+				panel.Controls.Add(tile);
+			}
+			gallery.Controls.Add(panel);
+			gallery.Show(this);
+		}
+
 		private void APPInstallerToolStripMenuItem_Click(object sender, EventArgs e) { }
 		private void Menu_Help_HomePage_Click(object sender, EventArgs e) { }
 		private void Menu_Help_Facebook_Click(object sender, EventArgs e) { }

@@ -51,5 +51,25 @@ namespace OPL_Manager.Tests
 			Assert.Empty(OPLM_Main.ReadHddGames("/nonexistent/disk", out error));
 			Assert.Equal("hdl_dump: /nonexistent/disk: no such device", error);
 		}
+
+		[Fact]
+		public void GalleryFindsJpgOrPngCover()
+		{
+			string folder = NewFolder(), art = Path.Combine(folder, "ART");
+			Directory.CreateDirectory(art);
+			File.WriteAllText(Path.Combine(art, "SLUS_111.11_COV.jpg"), "");
+			File.WriteAllText(Path.Combine(art, "SLES_222.22_COV.png"), "");
+			using (var main = new OPLM_Main { GameFolder = folder })
+			{
+				main.Games = new List<GameEntry>
+				{
+					new GameEntry { Title = "Jpg", GameID = "SLUS_111.11" },
+					new GameEntry { Title = "Png", GameID = "SLES_222.22" },
+					new GameEntry { Title = "None", GameID = "SCUS_333.33" }
+				};
+				Assert.Equal(new[] { "Jpg=" + Path.Combine(art, "SLUS_111.11_COV.jpg"), "Png=" + Path.Combine(art, "SLES_222.22_COV.png"), "None=" },
+					main.GalleryItems().Select(i => i.Key + "=" + i.Value));
+			}
+		}
 	}
 }
