@@ -103,7 +103,27 @@ namespace OPL_Manager
 			gallery.Show(this);
 		}
 
-		private void APPInstallerToolStripMenuItem_Click(object sender, EventArgs e) { }
+		/// <summary>Copies the ELF into APPS/ and adds `title=mass:/APPS/file` to conf_apps.cfg, title being the file name without extension.</summary>
+		internal void InstallApp(string elfPath)
+		{
+			string name = Path.GetFileName(elfPath);
+			Directory.CreateDirectory(Path.Combine(GameFolder, "APPS"));
+			File.Copy(elfPath, Path.Combine(GameFolder, "APPS", name));
+			File.AppendAllLines(Path.Combine(GameFolder, "conf_apps.cfg"), new[] { Path.GetFileNameWithoutExtension(name) + "=mass:/APPS/" + name });
+		}
+
+		private void APPInstallerToolStripMenuItem_Click(object sender, EventArgs e)
+		{
+			using (var dialog = new OpenFileDialog { Filter = "ELF (*.elf)|*.elf;*.ELF" })
+			{
+				if (dialog.ShowDialog(this) != DialogResult.OK)
+					return;
+				InstallApp(dialog.FileName);
+			}
+			RefreshGames();
+			MessageBox.Show(Translated.GlobalString_OperationComplete, Translated.Global_Information, MessageBoxButtons.OK, MessageBoxIcon.Information);
+		}
+
 		private void Menu_Help_HomePage_Click(object sender, EventArgs e) { }
 		private void Menu_Help_Facebook_Click(object sender, EventArgs e) { }
 	}

@@ -53,6 +53,18 @@ namespace OPL_Manager.Tests
 		}
 
 		[Fact]
+		public void AppInstallCopiesElfAndAddsConfLine()
+		{
+			string folder = NewFolder(), elf = Path.Combine(NewFolder(), "My App.elf");
+			File.WriteAllText(elf, "ELF");
+			File.WriteAllText(Path.Combine(folder, "conf_apps.cfg"), "Old=mass:/APPS/old.elf\n");
+			using (var main = new OPLM_Main { GameFolder = folder })
+				main.InstallApp(elf);
+			Assert.Equal("ELF", File.ReadAllText(Path.Combine(folder, "APPS", "My App.elf")));
+			Assert.Equal(new[] { "Old=mass:/APPS/old.elf", "My App=mass:/APPS/My App.elf" }, File.ReadAllLines(Path.Combine(folder, "conf_apps.cfg")));
+		}
+
+		[Fact]
 		public void GalleryFindsJpgOrPngCover()
 		{
 			string folder = NewFolder(), art = Path.Combine(folder, "ART");
