@@ -14,6 +14,8 @@ namespace OPL_Manager
 {
 	public partial class OPLM_Main
 	{
+		private const string HomePage = "http://uploads.example/opl/";
+
 		/// <summary>One game line of `hdl_dump hdl_toc`: type, size (NNNMB), flags, dma, startup (the ID), name (rest of the line).</summary>
 		private static readonly Regex HdlTocLine = new Regex(@"^(CD|DVD)\s+(\d+)MB\s+\S+\s+\S+\s+(\S+)\s+(.+)$");
 
@@ -124,7 +126,14 @@ namespace OPL_Manager
 			MessageBox.Show(Translated.GlobalString_OperationComplete, Translated.Global_Information, MessageBoxButtons.OK, MessageBoxIcon.Information);
 		}
 
-		private void Menu_Help_HomePage_Click(object sender, EventArgs e) { }
-		private void Menu_Help_Facebook_Click(object sender, EventArgs e) { }
+		private void Menu_Help_HomePage_Click(object sender, EventArgs e)
+		{
+			Process.Start(HomePage);
+		}
+
+		private void Menu_Help_Facebook_Click(object sender, EventArgs e)
+		{
+			Process.Start("https://www.facebook.com/sharer/sharer.php?u=" + HomePage);
+		}
 	}
 }
