@@ -120,11 +120,11 @@ Public Class BatchScreenShare
     End Sub
 
     Private Sub nextFile()
+        L_Status_Exists.Text = "Already Exists: " & countExists
+        L_Status_Shared.Text = "Shared: " & countUploaded
+
         If currentIndex < files.Count - 1 Then
             currentIndex = currentIndex + 1
-
-            L_Status_Exists.Text = "Already Exists: " & countExists
-            L_Status_Shared.Text = "Shared: " & countUploaded
 
             ' Value stays at most Maximum, which is files.Count. Three of eight gives 37.5, which
             ' Math.Round rounds to even as 38%.

@@ -35,12 +35,14 @@ Public Class BatchScreenShareTests
             Assert.Contains("SLUS_123.45_SCR.JPG - Response: OK", log)
             Assert.Contains("SLES_500.01_SCR2.JPG - Response: OK", log)
             Assert.DoesNotContain(log, Function(s) s.Contains("SLPM"))
+            Assert.Contains("Shared: 2", log)
             Assert.Equal({"SLES_500.01_SCR2.JPG", "SLUS_123.45_SCR.JPG"}, Directory.GetFiles(store).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
             Assert.Equal(File.ReadAllBytes(Path.Combine(art, "SLUS_123.45_SCR.JPG")), File.ReadAllBytes(Path.Combine(store, "SLUS_123.45_SCR.JPG")))
 
             log = RunDialog(art)
             Assert.Contains("SLUS_123.45_SCR.JPG - Already exists. Can't upload.", log)
             Assert.Contains("SLES_500.01_SCR2.JPG - Already exists. Can't upload.", log)
+            Assert.Contains("Already Exists: 2", log)
         Finally
             WebRequest.DefaultWebProxy = oldProxy
             server.Kill()
@@ -57,7 +59,7 @@ Public Class BatchScreenShareTests
         End Using
     End Sub
 
-    ''' <summary>Presses Start Sharing, closes the final message box, then the dialog; gives up after 30 s.</summary>
+    ''' <summary>Presses Start Sharing, closes the final message box, then the dialog; gives up after 30 s. Gives the log, then the Shared and Already Exists labels.</summary>
     Private Shared Function RunDialog(art As String) As List(Of String)
         Using dlg As New BatchScreenShare(), timer As New Timer With {.Interval = 100}
             Dim sawBox As Boolean = False
@@ -73,7 +75,7 @@ Public Class BatchScreenShareTests
             timer.Start()
             dlg.ShowDialog(art)
             Assert.True(sawBox, "no message box came")
-            Return dlg.ListBox1.Items.Cast(Of String)().ToList()
+            Return dlg.ListBox1.Items.Cast(Of String)().Concat({dlg.L_Status_Shared.Text, dlg.L_Status_Exists.Text}).ToList()
         End Using
     End Function
 
