@@ -52,7 +52,6 @@ namespace OPL_Manager
 		private ColumnHeader _ColumnHeader6;
 		private GroupBox _GroupBox2;
 		private Label _BadISO_errorMsg;
-		private System.ComponentModel.IContainer components;
 		private MenuStrip MainMenu;
 		private ToolStripMenuItem Menu_Settings;
 		private ToolStripMenuItem Menu_Tools;
