@@ -8,10 +8,7 @@ Public Class BatchScreenShareTests
         SaveJpeg(Path.Combine(art, "SLES_500.01_SCR2.JPG"), 250, 188, Color.Blue)
         SaveJpeg(Path.Combine(art, "SLPM_111.11_SCR.JPG"), 100, 100, Color.Green)
 
-        Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
+        Dim port As Integer = LocalWebServer.FreePort()
         Dim dir As String = Path.GetDirectoryName(GetType(BatchScreenShareTests).Assembly.Location)
         Do Until Directory.Exists(Path.Combine(dir, "stubs"))
             dir = Path.GetDirectoryName(dir)

@@ -14,17 +14,22 @@ Public Class LocalWebServer
 
     Public Sub New(pages As Dictionary(Of String, Tuple(Of String, Byte())))
         Me.pages = pages
-        Dim probe As New TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
-        probe.Stop()
-        BaseUrl = "http://127.0.0.1:" & port & "/"
+        BaseUrl = "http://127.0.0.1:" & FreePort() & "/"
         listener.Prefixes.Add(BaseUrl)
         listener.Start()
         Dim serving As New Thread(AddressOf Serve)
         serving.IsBackground = True
         serving.Start()
     End Sub
+
+    ''' <summary>A port on 127.0.0.1 that nothing listens on.</summary>
+    Public Shared Function FreePort() As Integer
+        Dim probe As New TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        Return port
+    End Function
 
     Private Sub Serve()
         While listener.IsListening
