@@ -97,7 +97,8 @@ namespace OPL_Manager
 			foreach (KeyValuePair<string, string> item in GalleryItems())
 			{
 				var tile = new FlowLayoutPanel { FlowDirection = FlowDirection.TopDown, Size = new Size(150, 250) };
-				tile.Controls.Add(new PictureBox { Size = new Size(140, 200), SizeMode = PictureBoxSizeMode.Zoom, ImageLocation = item.Value });
+				// The border makes libgdiplus under Mono paint a cover as big as the box (140x200), which it otherwise leaves blank.
+				tile.Controls.Add(new PictureBox { Size = new Size(140, 200), SizeMode = PictureBoxSizeMode.Zoom, BorderStyle = BorderStyle.FixedSingle, ImageLocation = item.Value });
 				tile.Controls.Add(new Label { Text = item.Key, Size = new Size(140, 40) });
 				panel.Controls.Add(tile);
 			}
