@@ -106,13 +106,15 @@ namespace OPL_Manager
 			gallery.Show(this);
 		}
 
-		/// <summary>Copies the ELF into APPS/ and adds `title=mass:/APPS/file` to conf_apps.cfg, title being the file name without extension.</summary>
+		/// <summary>Copies the ELF into APPS/ and adds `title=mass:/APPS/file` on a line of its own to conf_apps.cfg, title being the file name without extension. Throws IOException, changing nothing, when APPS/ already holds the file.</summary>
 		internal void InstallApp(string elfPath)
 		{
 			string name = Path.GetFileName(elfPath);
+			string conf = Path.Combine(GameFolder, "conf_apps.cfg");
 			Directory.CreateDirectory(Path.Combine(GameFolder, "APPS"));
 			File.Copy(elfPath, Path.Combine(GameFolder, "APPS", name));
-			File.AppendAllLines(Path.Combine(GameFolder, "conf_apps.cfg"), new[] { Path.GetFileNameWithoutExtension(name) + "=mass:/APPS/" + name });
+			string text = File.Exists(conf) ? File.ReadAllText(conf) : "";
+			File.AppendAllText(conf, (text == "" || text.EndsWith("\n") ? "" : Environment.NewLine) + Path.GetFileNameWithoutExtension(name) + "=mass:/APPS/" + name + Environment.NewLine);
 		}
 
 		private void APPInstallerToolStripMenuItem_Click(object sender, EventArgs e)
@@ -121,20 +123,37 @@ namespace OPL_Manager
 			{
 				if (dialog.ShowDialog(this) != DialogResult.OK)
 					return;
-				InstallApp(dialog.FileName);
+				try
+				{
+					InstallApp(dialog.FileName);
+				}
+				catch (IOException ex)
+				{
+					MessageBox.Show(this, ex.Message, Translated.Global_Error, MessageBoxButtons.OK, MessageBoxIcon.Error);
+					return;
+				}
 			}
 			RefreshGames();
 			MessageBox.Show(Translated.GlobalString_OperationComplete, Translated.Global_Information, MessageBoxButtons.OK, MessageBoxIcon.Information);
 		}
 
+		/// <summary>Opens the URL in the browser: on Linux (Mono, whose shell execute no longer takes a URL) through xdg-open, elsewhere through the shell.</summary>
+		private static void OpenUrl(string url)
+		{
+			if (Environment.OSVersion.Platform == PlatformID.Unix)
+				Process.Start(new ProcessStartInfo("xdg-open", "\"" + url + "\"") { UseShellExecute = false });
+			else
+				Process.Start(url);
+		}
+
 		private void Menu_Help_HomePage_Click(object sender, EventArgs e)
 		{
-			Process.Start(HomePage);
+			OpenUrl(HomePage);
 		}
 
 		private void Menu_Help_Facebook_Click(object sender, EventArgs e)
 		{
-			Process.Start("https://www.facebook.com/sharer/sharer.php?u=" + HomePage);
+			OpenUrl("https://www.facebook.com/sharer/sharer.php?u=" + HomePage);
 		}
 	}
 }

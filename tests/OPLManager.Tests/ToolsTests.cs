@@ -53,15 +53,42 @@ namespace OPL_Manager.Tests
 		}
 
 		[Fact]
-		public void AppInstallCopiesElfAndAddsConfLine()
+		public void AppInstallCopiesElfAndAddsConfLineOnceOnly()
 		{
-			string folder = NewFolder(), elf = Path.Combine(NewFolder(), "My App.elf");
+			string folder = NewFolder(), elf = Path.Combine(NewFolder(), "My App.elf"), conf = Path.Combine(folder, "conf_apps.cfg");
 			File.WriteAllText(elf, "ELF");
-			File.WriteAllText(Path.Combine(folder, "conf_apps.cfg"), "Old=mass:/APPS/old.elf\n");
+			File.WriteAllText(conf, "Old=mass:/APPS/old.elf");
 			using (var main = new OPLM_Main { GameFolder = folder })
+			{
 				main.InstallApp(elf);
+				File.WriteAllText(elf, "ELF 2");
+				Assert.Throws<IOException>(() => main.InstallApp(elf));
+			}
+			Assert.Equal(new[] { Path.Combine(folder, "APPS", "My App.elf") }, Directory.GetFiles(Path.Combine(folder, "APPS")));
 			Assert.Equal("ELF", File.ReadAllText(Path.Combine(folder, "APPS", "My App.elf")));
-			Assert.Equal(new[] { "Old=mass:/APPS/old.elf", "My App=mass:/APPS/My App.elf" }, File.ReadAllLines(Path.Combine(folder, "conf_apps.cfg")));
+			Assert.Equal(new[] { "Old=mass:/APPS/old.elf", "My App=mass:/APPS/My App.elf" }, File.ReadAllLines(conf));
+		}
+
+		[Fact]
+		public void HelpHomePageGoesToXdgOpen()
+		{
+			string bin = NewFolder(), log = Path.Combine(bin, "log"), script = Path.Combine(bin, "xdg-open");
+			File.WriteAllText(script, "#!/bin/sh\necho \"$#|$1\" > \"" + log + ".tmp\" && mv \"" + log + ".tmp\" \"" + log + "\"\n");
+			System.Diagnostics.Process.Start("chmod", "+x \"" + script + "\"").WaitForExit();
+			string path = Environment.GetEnvironmentVariable("PATH");
+			Environment.SetEnvironmentVariable("PATH", bin + ":" + path);
+			try
+			{
+				using (var main = new OPLM_Main())
+					main.Menu_Help_Homepage.PerformClick();
+				for (int i = 0; i < 100 && !File.Exists(log); i++)
+					System.Threading.Thread.Sleep(100);
+				Assert.Equal("1|http://uploads.example/opl/\n", File.ReadAllText(log));
+			}
+			finally
+			{
+				Environment.SetEnvironmentVariable("PATH", path);
+			}
 		}
 
 		[Fact]
