@@ -30,8 +30,13 @@ Public Class BatchScreenShare
             ' are queued.
             If filename.ToUpper.EndsWith("_SCR.JPG") Or filename.ToUpper.EndsWith("_SCR2.JPG") Then
                 ' Loading from a copy of the bytes leaves the file itself unlocked while its size
-                ' is checked.
-                Dim img As Image = Image.FromStream(New System.IO.MemoryStream(IO.File.ReadAllBytes(filename)))
+                ' is checked. A file that is no image is skipped.
+                Dim img As Image
+                Try
+                    img = Image.FromStream(New System.IO.MemoryStream(IO.File.ReadAllBytes(filename)))
+                Catch ex As ArgumentException
+                    Continue For
+                End Try
                 If img.Width = 250 And img.Height = 188 Then
                     countFound = countFound + 1
                     files.Add(filename)
@@ -81,6 +86,14 @@ Public Class BatchScreenShare
 
     Private Sub UploadValuesComleted(sender As Object, e As UploadValuesCompletedEventArgs)
         RemoveHandler client.UploadValuesCompleted, AddressOf UploadValuesComleted
+        client.Dispose()
+
+        ' A failed request is logged and its file skipped.
+        If e.Error IsNot Nothing Then
+            LogAdd(IO.Path.GetFileName(files(currentIndex)) & " - ERROR: " & e.Error.Message)
+            nextFile()
+            Return
+        End If
 
         ' Replies are compared after trimming and upper-casing. Anything other than UPLOAD or
         ' EXISTS is logged and skipped.
@@ -110,10 +123,19 @@ Public Class BatchScreenShare
     End Sub
 
     Private Sub UploadFileCompleted(sender As Object, e As UploadFileCompletedEventArgs)
+        ' A failed upload is logged, not counted, and its file skipped.
+        If e.Error IsNot Nothing Then
+            RemoveHandler client.UploadFileCompleted, AddressOf UploadFileCompleted
+            client.Dispose()
+            LogAdd(IO.Path.GetFileName(files(currentIndex)) & " - ERROR: " & e.Error.Message)
+            nextFile()
+            Return
+        End If
         Dim rep_byte As Byte() = e.Result
         Dim response As String = System.Text.Encoding.UTF8.GetString(rep_byte)
         LogAdd(IO.Path.GetFileName(files(currentIndex)) & " - Response: " & response)
         RemoveHandler client.UploadFileCompleted, AddressOf UploadFileCompleted
+        client.Dispose()
         ' Counts every completed upload whatever the response text says.
         countUploaded = countUploaded + 1
         nextFile()
@@ -135,6 +157,10 @@ Public Class BatchScreenShare
             Application.DoEvents()
             UploadHash()
         Else
+            ' The bar and labels show the end also when there was only one file.
+            ProgressBar1.Value = files.Count
+            L_Status_Progress.Text = "Progress: 100%"
+            L_Status_Fileof.Text = "File " & files.Count & " of " & files.Count
             LogAdd("Sharing complete!!!")
             MsgBox("All uploaded!")
         End If
