@@ -23,11 +23,11 @@ Public Class AmazonMeta
         ' read, and any request error propagates to the caller.
         Dim _uri As Uri = New Uri(URL)
         Dim req As HttpWebRequest = DirectCast(WebRequest.Create(_uri), HttpWebRequest)
-        Dim resp As HttpWebResponse = DirectCast(req.GetResponse(), HttpWebResponse)
-        Dim sr As StreamReader = New StreamReader(resp.GetResponseStream(), System.Text.Encoding.UTF8)
-        Dim html As String = sr.ReadToEnd()
-        sr.Close()
-        resp.Close()
+        Dim html As String
+        Using resp As HttpWebResponse = DirectCast(req.GetResponse(), HttpWebResponse),
+              sr As StreamReader = New StreamReader(resp.GetResponseStream(), System.Text.Encoding.UTF8)
+            html = sr.ReadToEnd()
+        End Using
 
         Dim htmlDoc As New HtmlDocument()
         htmlDoc.LoadHtml(html)
