@@ -123,10 +123,11 @@ Public Class BatchScreenShare
     End Sub
 
     Private Sub UploadFileCompleted(sender As Object, e As UploadFileCompletedEventArgs)
+        RemoveHandler client.UploadFileCompleted, AddressOf UploadFileCompleted
+        client.Dispose()
+
         ' A failed upload is logged, not counted, and its file skipped.
         If e.Error IsNot Nothing Then
-            RemoveHandler client.UploadFileCompleted, AddressOf UploadFileCompleted
-            client.Dispose()
             LogAdd(IO.Path.GetFileName(files(currentIndex)) & " - ERROR: " & e.Error.Message)
             nextFile()
             Return
@@ -134,8 +135,6 @@ Public Class BatchScreenShare
         Dim rep_byte As Byte() = e.Result
         Dim response As String = System.Text.Encoding.UTF8.GetString(rep_byte)
         LogAdd(IO.Path.GetFileName(files(currentIndex)) & " - Response: " & response)
-        RemoveHandler client.UploadFileCompleted, AddressOf UploadFileCompleted
-        client.Dispose()
         ' Counts every completed upload whatever the response text says.
         countUploaded = countUploaded + 1
         nextFile()
