@@ -75,8 +75,10 @@ Public Class BatchScreenShareTests
                     Do While read < length
                         read += stream.Read(body, read, length - read)
                     Loop
-                    Dim reply As String = If(head.Contains("upload_scr_check.php"), "200 OK" & vbCrLf & "Content-Length: 6", "500 Server Error" & vbCrLf & "Content-Length: 0")
-                    Dim bytes As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.1 " & reply & vbCrLf & "Connection: close" & vbCrLf & vbCrLf & If(reply.StartsWith("200"), "UPLOAD", ""))
+                    Dim check As Boolean = head.Contains("upload_scr_check.php")
+                    Dim answer As String = If(check, "UPLOAD", "")
+                    Dim bytes As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.1 " & If(check, "200 OK", "500 Server Error") & vbCrLf &
+                        "Content-Length: " & answer.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf & answer)
                     stream.Write(bytes, 0, bytes.Length)
                 End Using
             Loop
