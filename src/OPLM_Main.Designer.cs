@@ -21,16 +21,16 @@ namespace OPL_Manager
 			set
 			{
 				EventHandler value_EventHandler = Menu_Settings_CfgDevToggle_Click;
-				ToolStripMenuItem biv_Menu_Settings_CfgDevToggle = _Menu_Settings_CfgDevToggle;
-				if (biv_Menu_Settings_CfgDevToggle != null)
+				ToolStripMenuItem menuItem = _Menu_Settings_CfgDevToggle;
+				if (menuItem != null)
 				{
-                    biv_Menu_Settings_CfgDevToggle.Click -= value_EventHandler;
+                    menuItem.Click -= value_EventHandler;
 				}
 				_Menu_Settings_CfgDevToggle = value;
-				biv_Menu_Settings_CfgDevToggle = _Menu_Settings_CfgDevToggle;
-				if (biv_Menu_Settings_CfgDevToggle != null)
+				menuItem = _Menu_Settings_CfgDevToggle;
+				if (menuItem != null)
 				{
-                    biv_Menu_Settings_CfgDevToggle.Click += value_EventHandler;
+                    menuItem.Click += value_EventHandler;
 				}
 			}
 		}
@@ -58,16 +58,16 @@ namespace OPL_Manager
 			set
 			{
 				EventHandler value_EventHandler = Menu_LocalHDDOptions_GetList_Click;
-				ToolStripMenuItem biv_Menu_LocalHDDOptions_GetList = _Menu_LocalHDDOptions_GetList;
-				if (biv_Menu_LocalHDDOptions_GetList != null)
+				ToolStripMenuItem menuItem = _Menu_LocalHDDOptions_GetList;
+				if (menuItem != null)
 				{
-                    biv_Menu_LocalHDDOptions_GetList.Click -= value_EventHandler;
+                    menuItem.Click -= value_EventHandler;
 				}
 				_Menu_LocalHDDOptions_GetList = value;
-				biv_Menu_LocalHDDOptions_GetList = _Menu_LocalHDDOptions_GetList;
-				if (biv_Menu_LocalHDDOptions_GetList != null)
+				menuItem = _Menu_LocalHDDOptions_GetList;
+				if (menuItem != null)
 				{
-                    biv_Menu_LocalHDDOptions_GetList.Click += value_EventHandler;
+                    menuItem.Click += value_EventHandler;
 				}
 			}
 		}
@@ -82,16 +82,16 @@ namespace OPL_Manager
 			set
 			{
 				EventHandler value_EventHandler = Menu_Settings_UseOldIsoFormat_Click;
-				ToolStripMenuItem biv_Menu_Settings_UseOldIsoFormat = _Menu_Settings_UseOldIsoFormat;
-				if (biv_Menu_Settings_UseOldIsoFormat != null)
+				ToolStripMenuItem menuItem = _Menu_Settings_UseOldIsoFormat;
+				if (menuItem != null)
 				{
-                    biv_Menu_Settings_UseOldIsoFormat.Click -= value_EventHandler;
+                    menuItem.Click -= value_EventHandler;
 				}
 				_Menu_Settings_UseOldIsoFormat = value;
-				biv_Menu_Settings_UseOldIsoFormat = _Menu_Settings_UseOldIsoFormat;
-				if (biv_Menu_Settings_UseOldIsoFormat != null)
+				menuItem = _Menu_Settings_UseOldIsoFormat;
+				if (menuItem != null)
 				{
-                    biv_Menu_Settings_UseOldIsoFormat.Click += value_EventHandler;
+                    menuItem.Click += value_EventHandler;
 				}
 			}
 		}
@@ -106,16 +106,16 @@ namespace OPL_Manager
 			set
 			{
 				EventHandler value_EventHandler = Menu_Tools_GameGallery_Click;
-				ToolStripMenuItem biv_Menu_Tools_OplSimulator = _Menu_Tools_OplSimulator;
-				if (biv_Menu_Tools_OplSimulator != null)
+				ToolStripMenuItem menuItem = _Menu_Tools_OplSimulator;
+				if (menuItem != null)
 				{
-                    biv_Menu_Tools_OplSimulator.Click -= value_EventHandler;
+                    menuItem.Click -= value_EventHandler;
 				}
 				_Menu_Tools_OplSimulator = value;
-				biv_Menu_Tools_OplSimulator = _Menu_Tools_OplSimulator;
-				if (biv_Menu_Tools_OplSimulator != null)
+				menuItem = _Menu_Tools_OplSimulator;
+				if (menuItem != null)
 				{
-                    biv_Menu_Tools_OplSimulator.Click += value_EventHandler;
+                    menuItem.Click += value_EventHandler;
 				}
 			}
 		}
@@ -195,16 +195,16 @@ namespace OPL_Manager
 			set
 			{
 				EventHandler value_EventHandler = APPInstallerToolStripMenuItem_Click;
-				ToolStripMenuItem biv_Menu_Tools_APPInstaller = _Menu_Tools_APPInstaller;
-				if (biv_Menu_Tools_APPInstaller != null)
+				ToolStripMenuItem menuItem = _Menu_Tools_APPInstaller;
+				if (menuItem != null)
 				{
-                    biv_Menu_Tools_APPInstaller.Click -= value_EventHandler;
+                    menuItem.Click -= value_EventHandler;
 				}
 				_Menu_Tools_APPInstaller = value;
-				biv_Menu_Tools_APPInstaller = _Menu_Tools_APPInstaller;
-				if (biv_Menu_Tools_APPInstaller != null)
+				menuItem = _Menu_Tools_APPInstaller;
+				if (menuItem != null)
 				{
-                    biv_Menu_Tools_APPInstaller.Click += value_EventHandler;
+                    menuItem.Click += value_EventHandler;
 				}
 			}
 		}
@@ -219,16 +219,16 @@ namespace OPL_Manager
             set
             {
                 EventHandler value_EventHandler = Menu_Tools_ConvertISONaming_Click;
-                ToolStripMenuItem biv_Menu_Tools_ConvertISONaming = _Menu_Tools_ConvertISONaming;
-                if (biv_Menu_Tools_ConvertISONaming != null)
+                ToolStripMenuItem menuItem = _Menu_Tools_ConvertISONaming;
+                if (menuItem != null)
                 {
-                    biv_Menu_Tools_ConvertISONaming.Click -= value_EventHandler;
+                    menuItem.Click -= value_EventHandler;
                 }
                 _Menu_Tools_ConvertISONaming = value;
-                biv_Menu_Tools_ConvertISONaming = _Menu_Tools_ConvertISONaming;
-                if (biv_Menu_Tools_ConvertISONaming != null)
+                menuItem = _Menu_Tools_ConvertISONaming;
+                if (menuItem != null)
                 {
-                    biv_Menu_Tools_ConvertISONaming.Click += value_EventHandler;
+                    menuItem.Click += value_EventHandler;
                 }
             }
         }
@@ -243,16 +243,16 @@ namespace OPL_Manager
 			set
 			{
 				EventHandler value_EventHandler = Menu_Help_Facebook_Click;
-				ToolStripMenuItem biv_Menu_Help_Facebook = _Menu_Help_Facebook;
-				if (biv_Menu_Help_Facebook != null)
+				ToolStripMenuItem menuItem = _Menu_Help_Facebook;
+				if (menuItem != null)
 				{
-                    biv_Menu_Help_Facebook.Click -= value_EventHandler;
+                    menuItem.Click -= value_EventHandler;
 				}
 				_Menu_Help_Facebook = value;
-				biv_Menu_Help_Facebook = _Menu_Help_Facebook;
-				if (biv_Menu_Help_Facebook != null)
+				menuItem = _Menu_Help_Facebook;
+				if (menuItem != null)
 				{
-                    biv_Menu_Help_Facebook.Click += value_EventHandler;
+                    menuItem.Click += value_EventHandler;
 				}
 			}
 		}
@@ -267,16 +267,16 @@ namespace OPL_Manager
 			set
 			{
 				EventHandler value_EventHandler = Menu_Help_HomePage_Click;
-				ToolStripMenuItem biv_Menu_Help_Homepage = _Menu_Help_Homepage;
-				if (biv_Menu_Help_Homepage != null)
+				ToolStripMenuItem menuItem = _Menu_Help_Homepage;
+				if (menuItem != null)
 				{
-                    biv_Menu_Help_Homepage.Click -= value_EventHandler;
+                    menuItem.Click -= value_EventHandler;
 				}
 				_Menu_Help_Homepage = value;
-				biv_Menu_Help_Homepage = _Menu_Help_Homepage;
-				if (biv_Menu_Help_Homepage != null)
+				menuItem = _Menu_Help_Homepage;
+				if (menuItem != null)
 				{
-                    biv_Menu_Help_Homepage.Click += value_EventHandler;
+                    menuItem.Click += value_EventHandler;
 				}
 			}
 		}
@@ -291,16 +291,16 @@ namespace OPL_Manager
 			set
 			{
 				EventHandler value_EventHandler = BadISO_BatchRename_Click;
-				Button biv_BadISO_BatchRenameISO = _BadISO_BatchRenameISO;
-				if (biv_BadISO_BatchRenameISO != null)
+				Button button = _BadISO_BatchRenameISO;
+				if (button != null)
 				{
-                    biv_BadISO_BatchRenameISO.Click -= value_EventHandler;
+                    button.Click -= value_EventHandler;
 				}
 				_BadISO_BatchRenameISO = value;
-				biv_BadISO_BatchRenameISO = _BadISO_BatchRenameISO;
-				if (biv_BadISO_BatchRenameISO != null)
+				button = _BadISO_BatchRenameISO;
+				if (button != null)
 				{
-                    biv_BadISO_BatchRenameISO.Click += value_EventHandler;
+                    button.Click += value_EventHandler;
 				}
 			}
 		}
@@ -328,16 +328,16 @@ namespace OPL_Manager
 			set
 			{
 				EventHandler value_EventHandler = BadISO_BatchRenameVCD_Click;
-				Button biv_BadISO_BatchRenameVCD = _BadISO_BatchRenameVCD;
-				if (biv_BadISO_BatchRenameVCD != null)
+				Button button = _BadISO_BatchRenameVCD;
+				if (button != null)
 				{
-                    biv_BadISO_BatchRenameVCD.Click -= value_EventHandler;
+                    button.Click -= value_EventHandler;
 				}
 				_BadISO_BatchRenameVCD = value;
-				biv_BadISO_BatchRenameVCD = _BadISO_BatchRenameVCD;
-				if (biv_BadISO_BatchRenameVCD != null)
+				button = _BadISO_BatchRenameVCD;
+				if (button != null)
 				{
-                    biv_BadISO_BatchRenameVCD.Click += value_EventHandler;
+                    button.Click += value_EventHandler;
 				}
 			}
 		}
