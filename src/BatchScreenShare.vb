@@ -132,8 +132,7 @@ Public Class BatchScreenShare
             nextFile()
             Return
         End If
-        Dim rep_byte As Byte() = e.Result
-        Dim response As String = System.Text.Encoding.UTF8.GetString(rep_byte)
+        Dim response As String = System.Text.Encoding.UTF8.GetString(e.Result)
         LogAdd(IO.Path.GetFileName(files(currentIndex)) & " - Response: " & response)
         ' Counts every completed upload whatever the response text says.
         countUploaded = countUploaded + 1
