@@ -164,7 +164,7 @@ namespace OPL_Manager
 			this.GroupBox1.Size = new Size(264, 50);
 			this.GroupBox1.Text = Translated.MAIN_TOOLBAR_VIEW;
 			CheckBox[] filters = { this.CB_Filter_PS2, this.CB_Filter_POPS, this.CB_Filter_APPS };
-			for (int i = 0; i < 3; i++)
+			for (int i = 0; i < Kinds.Length; i++)
 			{
 				filters[i].AutoSize = true;
 				filters[i].Checked = true;
@@ -179,7 +179,7 @@ namespace OPL_Manager
 				{ this.GlobalStats_PS2, this.GlobalStats_PS2_Count, this.GlobalStats_PS2_Size },
 				{ this.GlobalStats_PS1, this.GlobalStats_PS1_Count, this.GlobalStats_PS1_Size },
 				{ this.GlobalStats_APPS, this.GlobalStats_APP_Count, this.GlobalStats_APP_Size } };
-			for (int i = 0; i < 3; i++)
+			for (int i = 0; i < Kinds.Length; i++)
 				for (int j = 0; j < 3; j++)
 				{
 					stats[i, j].Anchor = AnchorStyles.Top | AnchorStyles.Right;
@@ -312,7 +312,7 @@ namespace OPL_Manager
 			GameList.EndUpdate();
 			Label[] counts = { GlobalStats_PS2_Count, GlobalStats_PS1_Count, GlobalStats_APP_Count };
 			Label[] sizes = { GlobalStats_PS2_Size, GlobalStats_PS1_Size, GlobalStats_APP_Size };
-			for (int i = 0; i < 3; i++)
+			for (int i = 0; i < Kinds.Length; i++)
 			{
 				List<GameEntry> kind = Games.FindAll(game => game.Type == Kinds[i]);
 				counts[i].Text = string.Format(Translated.MAIN_TAB_MAIN_GLOBALSTATS_COUNT, kind.Count);
