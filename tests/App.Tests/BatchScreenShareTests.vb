@@ -42,48 +42,20 @@ Public Class BatchScreenShareTests
             Assert.Contains("Already Exists: 2", log)
 
             ' An upload that fails, then a server that can't be reached: each file is logged as an error and skipped.
-            Dim failing As New Sockets.TcpListener(IPAddress.Loopback, 0)
-            failing.Start()
-            Call New Threading.Thread(Sub() AnswerUploadThenFail(failing)) With {.IsBackground = True}.Start()
-            WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & CType(failing.LocalEndpoint, IPEndPoint).Port)
-            log = RunDialog(art)
-            Assert.Contains(log, Function(s) s.StartsWith("SLUS_123.45_SCR.JPG - ERROR: ") And s.Contains("(500)"))
-            Assert.Contains(log, Function(s) s.StartsWith("SLES_500.01_SCR2.JPG - ERROR: ") And s.Contains("(500)"))
+            Using failing As New LocalWebServer(New Dictionary(Of String, Tuple(Of String, Byte())) From {
+                    {"/opl/upload_scr_check.php", Tuple.Create("text/plain", Text.Encoding.ASCII.GetBytes("UPLOAD"))}})
+                WebRequest.DefaultWebProxy = New WebProxy(failing.BaseUrl)
+                log = RunDialog(art)
+            End Using
+            Assert.Contains(log, Function(s) s.StartsWith("SLUS_123.45_SCR.JPG - ERROR: ") And s.Contains("(404)"))
+            Assert.Contains(log, Function(s) s.StartsWith("SLES_500.01_SCR2.JPG - ERROR: ") And s.Contains("(404)"))
             Assert.Contains("Shared: 0", log)
-            failing.Stop()
             log = RunDialog(art)
             Assert.Equal(2, log.Where(Function(s) s.Contains(" - ERROR: ")).Count())
         Finally
             WebRequest.DefaultWebProxy = oldProxy
             server.Kill()
             server.WaitForExit()
-        End Try
-    End Sub
-
-    ''' <summary>Answers each hash check with UPLOAD and each upload with 500, one connection at a time, until the listener stops.</summary>
-    Private Shared Sub AnswerUploadThenFail(listener As Sockets.TcpListener)
-        Try
-            Do
-                Using client As Sockets.TcpClient = listener.AcceptTcpClient(), stream As Sockets.NetworkStream = client.GetStream()
-                    Dim head As String = ""
-                    Do Until head.EndsWith(vbCrLf & vbCrLf)
-                        head &= ChrW(stream.ReadByte())
-                    Loop
-                    Dim length As Integer = CInt(Val(Text.RegularExpressions.Regex.Match(head, "Content-Length: (\d+)", Text.RegularExpressions.RegexOptions.IgnoreCase).Groups(1).Value))
-                    Dim body(length) As Byte
-                    Dim read As Integer = 0
-                    Do While read < length
-                        read += stream.Read(body, read, length - read)
-                    Loop
-                    Dim check As Boolean = head.Contains("upload_scr_check.php")
-                    Dim answer As String = If(check, "UPLOAD", "")
-                    Dim bytes As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.1 " & If(check, "200 OK", "500 Server Error") & vbCrLf &
-                        "Content-Length: " & answer.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf & answer)
-                    stream.Write(bytes, 0, bytes.Length)
-                End Using
-            Loop
-        Catch ex As Exception
-            ' The listener was stopped.
         End Try
     End Sub
 

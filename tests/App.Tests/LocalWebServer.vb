@@ -3,7 +3,7 @@ Imports System.Net.Sockets
 Imports System.Threading
 
 ''' <summary>
-''' Serves fixed pages from 127.0.0.1 for the tests; any other path answers 404.
+''' Serves fixed pages from 127.0.0.1 for the tests, also as a proxy; any other path answers 404.
 ''' </summary>
 Public Class LocalWebServer
     Implements IDisposable
@@ -15,7 +15,8 @@ Public Class LocalWebServer
     Public Sub New(pages As Dictionary(Of String, Tuple(Of String, Byte())))
         Me.pages = pages
         BaseUrl = "http://127.0.0.1:" & FreePort() & "/"
-        listener.Prefixes.Add(BaseUrl)
+        ' Any host name, so that requests sent to it as a proxy are served too.
+        listener.Prefixes.Add(BaseUrl.Replace("127.0.0.1", "*"))
         listener.Start()
         Dim serving As New Thread(AddressOf Serve)
         serving.IsBackground = True
